@@ -1,0 +1,13 @@
+Namespace Cylaza.Mediware.CAS.Domain
+    Public Class DoctorDto
+        Public Property DocName As String
+    End Class
+
+    Public Class CareDeskSettingsDto
+        Public Property ShowSignificantData As Boolean
+    End Class
+
+    ''' <summary>The page creates it and uses no member.</summary>
+    Public Class OpConsultDto
+    End Class
+End Namespace
