@@ -1,6 +1,10 @@
 #!/usr/bin/env bash
-# Builds the page and runs the tests against a local PostgreSQL with the schema loaded.
+# Builds the page and the tests, starts the page with scripts/start.sh, runs the tests against it
+# and stops it again.
 set -e
 cd "$(dirname "$0")/.."
-bash scripts/db.sh
-dotnet test tests/Tests.vbproj
+dotnet build tests/Tests.vbproj -nologo -v q
+bash scripts/start.sh &
+trap 'kill $! 2>/dev/null; wait' EXIT
+for i in $(seq 60); do curl -sf -o /dev/null "http://127.0.0.1:${PORT:-8080}/SignIn.ashx" && break; sleep 2; done
+dotnet test tests/Tests.vbproj --no-build
