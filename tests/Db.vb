@@ -34,4 +34,12 @@ Public Module Db
         Exec("INSERT INTO patients VALUES (@p0, @p1, @p2, @p3)", ptNo, name, sex, dob)
         Return ptNo
     End Function
+
+    ''' <summary>An admission with entries on 1 and 3 April 2026; returns its number.</summary>
+    Public Function AddAdmission(ByVal ptNo As String, ByVal codes As String()) As String
+        Dim ipNo As String = NewKey("I")
+        Exec("INSERT INTO ip_admissions VALUES (@p0, @p1, @p2, @p3)", ipNo, ptNo, codes(0), codes(1))
+        Exec("INSERT INTO ip_nurse_assessments (ip_no, ipd_entdate) VALUES (@p0, '2026-04-01 08:00'), (@p0, '2026-04-03 09:00')", ipNo)
+        Return ipNo
+    End Function
 End Module

@@ -51,9 +51,7 @@ Public Class PageTests
     Public Sub InpatientAssessmentsAreListedForNurseStation()
         Dim codes As String() = AddHospitalAndDoctor("Ward Hospital", "Cara Das", "Medicine")
         Dim ptNo As String = AddPatient("x", "F", #1/1/1980#)
-        Dim ipNo As String = NewKey("I")
-        Exec("INSERT INTO ip_admissions VALUES (@p0, @p1, @p2, @p3)", ipNo, ptNo, codes(0), codes(1))
-        Exec("INSERT INTO ip_nurse_assessments (ip_no, ipd_entdate) VALUES (@p0, '2026-04-01 08:00'), (@p0, '2026-04-03 09:00')", ipNo)
+        Dim ipNo As String = AddAdmission(ptNo, codes)
         Exec("INSERT INTO op_nurse_visits (pt_no, visit_date) VALUES (@p0, '2026-06-01')", ptNo)
 
         Dim html As String = Open("pt_no=" & ptNo & "&EntryFrom=NS&IpNo=" & ipNo)
