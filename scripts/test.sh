@@ -4,7 +4,7 @@
 set -e
 cd "$(dirname "$0")/.."
 dotnet build tests/Tests.vbproj -nologo -v q
-bash scripts/start.sh &
+PORT=8080 bash scripts/start.sh &  # the port of BaseUrl in tests/App.config
 trap 'kill $! 2>/dev/null; wait' EXIT
-for i in $(seq 60); do curl -sf -o /dev/null "http://127.0.0.1:${PORT:-8080}/SignIn.ashx" && break; sleep 2; done
+for i in $(seq 60); do curl -sf -o /dev/null "http://127.0.0.1:8080/SignIn.ashx" && break; sleep 2; done
 dotnet test tests/Tests.vbproj --no-build
