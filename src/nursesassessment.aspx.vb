@@ -161,7 +161,7 @@ Partial Class EMR_NursesAssessment
                         ' The date, code and name values written into markup go through Enc. This
                         ' row's serial number comes from ip_no and its hospital code from Mh_code.
                         ' The outpatient loop reads Slno and Mhcode for the same attributes.
-                        strDateHTML = strDateHTML & "<td data-slno='" & Enc(IpnursesAssesmentDates.Rows(day)("ip_no")) & "' data-Mhcode = '" & Enc(IpnursesAssesmentDates.Rows(day)("Mh_code")) & "' data-visitdate='" & cldbfunction.GetDateString(CDate(IpnursesAssesmentDates.Rows(day)("ipd_entdate")), "dd/MM/yyyy") & "'>" & cldbfunction.GetDateString(CDate(IpnursesAssesmentDates.Rows(day)("ipd_entdate")), "dd/MM/yyyy") & "<input type='hidden' id='hdnEntryDate' value='" & Enc(ipnursestationdata) & "'/> </td>"
+                        strDateHTML = strDateHTML & "<td data-slno='" & Enc(IpnursesAssesmentDates.Rows(day)("ip_no")) & "' data-Mhcode = '" & Enc(IpnursesAssesmentDates.Rows(day)("Mh_code")) & "' data-visitdate='" & ipnursestationdata & "'>" & ipnursestationdata & "<input type='hidden' id='hdnEntryDate' value='" & Enc(ipnursestationdata) & "'/> </td>"
                         strDateHTML = strDateHTML & "<td>" & Enc(IpnursesAssesmentDates.Rows(day)("salali")) & " " & Enc(IpnursesAssesmentDates.Rows(day)("admitdname")) & ", " & Enc(IpnursesAssesmentDates.Rows(day)("Speciality")) & "</td>"
                         strDateHTML = strDateHTML & "<td>" & Enc(IpnursesAssesmentDates.Rows(day)("MHC_DESC")) & "</td>"
                         strDateHTML = strDateHTML & "<td style='display:none;'> <input type='hidden' id='hdnDocCode' value='" & Enc(IpnursesAssesmentDates.Rows(day)("DO_CODE")) & "' > </td>"
@@ -223,7 +223,7 @@ Partial Class EMR_NursesAssessment
                         End If
                         ' Same cell layout as the inpatient loop, so client code can read both
                         ' lists alike. Only the source columns differ.
-                        strDateHTML = strDateHTML & "<td data-slno='" & Enc(nursesAssesmentdates.Rows(day)("Slno")) & "' data-Mhcode = '" & Enc(nursesAssesmentdates.Rows(day)("Mhcode")) & "' data-visitdate='" & cldbfunction.GetDateString(CDate(nursesAssesmentdates.Rows(day)("visitDate")), "dd/MM/yyyy") & "'>" & cldbfunction.GetDateString(CDate(nursesAssesmentdates.Rows(day)("visitDate")), "dd/MM/yyyy") & "<input type='hidden' id='hdnEntryDate' value='" & Enc(opdatedat) & "'/> </td>"
+                        strDateHTML = strDateHTML & "<td data-slno='" & Enc(nursesAssesmentdates.Rows(day)("Slno")) & "' data-Mhcode = '" & Enc(nursesAssesmentdates.Rows(day)("Mhcode")) & "' data-visitdate='" & opdatedat & "'>" & opdatedat & "<input type='hidden' id='hdnEntryDate' value='" & Enc(opdatedat) & "'/> </td>"
                         strDateHTML = strDateHTML & "<td>" & Enc(nursesAssesmentdates.Rows(day)("SalutAlieas")) & " " & Enc(nursesAssesmentdates.Rows(day)("DOC_NAME")) & ", " & Enc(nursesAssesmentdates.Rows(day)("Speciality")) & "</td>"
                         strDateHTML = strDateHTML & "<td>" & Enc(nursesAssesmentdates.Rows(day)("MHC_DESC")) & "</td>"
                         strDateHTML = strDateHTML & "<td style='display:none;'> <input type='hidden' id='hdnDocCode' value='" & Enc(nursesAssesmentdates.Rows(day)("DO_CODE")) & "' > </td>"

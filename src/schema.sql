@@ -36,7 +36,7 @@ CREATE TABLE IF NOT EXISTS ip_admissions (
 CREATE TABLE IF NOT EXISTS ip_nurse_assessments (
     id           serial PRIMARY KEY,
     ip_no        varchar(20) NOT NULL REFERENCES ip_admissions,
-    ipd_entdate  timestamp NOT NULL
+    ipd_entdate  timestamp
 );
 
 CREATE TABLE IF NOT EXISTS care_desk_settings (

@@ -45,6 +45,10 @@ Public Class PageTests
         Assert.Contains("<td>Dr. Anna O&#39;Neil &lt;b&gt;, ENT</td>", html)
 
         Assert.Equal({"02/01/2026"}, ListedDates(Open("pt_no=" & ptNo & "&DoCode=" & older(1))))
+
+        Dim undated As String = AddPatient("x", "F", #1/1/1980#)
+        Exec("INSERT INTO op_nurse_visits (pt_no, visit_date) VALUES (@p0, NULL), (@p0, '2026-01-02')", undated)
+        Assert.Equal({"", "02/01/2026"}, ListedDates(Open("pt_no=" & undated)))
     End Sub
 
     <Fact>
@@ -60,6 +64,9 @@ Public Class PageTests
         Assert.Equal("Dr. Cara Das, Medicine", Field(html, "spnDoctor"))
         Assert.Equal(codes(0), Field(html, "hdnMhCode"))
         Assert.Equal({"01/06/2026"}, ListedDates(Open("pt_no=" & ptNo & "&EntryFrom=NS&IpNo=")))
+
+        Exec("INSERT INTO ip_nurse_assessments (ip_no, ipd_entdate) VALUES (@p0, NULL)", ipNo)
+        Assert.Equal({"", "03/04/2026", "01/04/2026"}, ListedDates(Open("pt_no=" & ptNo & "&EntryFrom=NS&IpNo=" & ipNo)))
     End Sub
 
     <Fact>
@@ -109,7 +116,7 @@ Public Class PageTests
     <Fact>
     Public Sub FailureIsLoggedAndThePageStillRenders()
         Dim ptNo As String = AddPatient("x", "F", #1/1/1980#)
-        Exec("INSERT INTO op_nurse_visits (pt_no, visit_date) VALUES (@p0, NULL)", ptNo)
+        Exec("INSERT INTO op_nurse_visits (pt_no, visit_date) VALUES (@p0, 'infinity')", ptNo)
         Assert.EndsWith("</html>" & vbCrLf, Open("pt_no=" & ptNo))
         Dim log As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, ConfigurationManager.AppSettings("LogFile")))
         Assert.Contains("Method : LoadPreviousVisits , Exception: ", log)
