@@ -38,6 +38,8 @@ CREATE TABLE IF NOT EXISTS ip_nurse_assessments (
     ip_no        varchar(20) NOT NULL REFERENCES ip_admissions,
     ipd_entdate  timestamp
 );
+-- For databases created while the column was still NOT NULL.
+ALTER TABLE ip_nurse_assessments ALTER COLUMN ipd_entdate DROP NOT NULL;
 
 CREATE TABLE IF NOT EXISTS care_desk_settings (
     ho_code                varchar(20) PRIMARY KEY,
