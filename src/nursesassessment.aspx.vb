@@ -146,9 +146,9 @@ Partial Class EMR_NursesAssessment
                     strDateHTML = strDateHTML & "</tr>"
                     For day As Integer = 0 To IpnursesAssesmentDates.Rows.Count - 1
 
-                        Dim ipnursestationdata As String = ""
+                        Dim rowDate As String = ""
                         If Not IsDBNull(IpnursesAssesmentDates.Rows(day)("ipd_entdate")) Then
-                            ipnursestationdata = cldbfunction.GetDateString(CDate(IpnursesAssesmentDates.Rows(day)("ipd_entdate")), "dd/MM/yyyy")
+                            rowDate = cldbfunction.GetDateString(CDate(IpnursesAssesmentDates.Rows(day)("ipd_entdate")), "dd/MM/yyyy")
                         End If
                         ' Only the first row is marked selected. It is the same row that filled
                         ' spnDate, spnHospital, spnDoctor and the hidden codes above, so the
@@ -161,7 +161,7 @@ Partial Class EMR_NursesAssessment
                         ' The date, code and name values written into markup go through Enc. This
                         ' row's serial number comes from ip_no and its hospital code from Mh_code.
                         ' The outpatient loop reads Slno and Mhcode for the same attributes.
-                        strDateHTML = strDateHTML & "<td data-slno='" & Enc(IpnursesAssesmentDates.Rows(day)("ip_no")) & "' data-Mhcode = '" & Enc(IpnursesAssesmentDates.Rows(day)("Mh_code")) & "' data-visitdate='" & ipnursestationdata & "'>" & ipnursestationdata & "<input type='hidden' id='hdnEntryDate' value='" & Enc(ipnursestationdata) & "'/> </td>"
+                        strDateHTML = strDateHTML & "<td data-slno='" & Enc(IpnursesAssesmentDates.Rows(day)("ip_no")) & "' data-Mhcode = '" & Enc(IpnursesAssesmentDates.Rows(day)("Mh_code")) & "' data-visitdate='" & rowDate & "'>" & rowDate & "<input type='hidden' id='hdnEntryDate' value='" & Enc(rowDate) & "'/> </td>"
                         strDateHTML = strDateHTML & "<td>" & Enc(IpnursesAssesmentDates.Rows(day)("salali")) & " " & Enc(IpnursesAssesmentDates.Rows(day)("admitdname")) & ", " & Enc(IpnursesAssesmentDates.Rows(day)("Speciality")) & "</td>"
                         strDateHTML = strDateHTML & "<td>" & Enc(IpnursesAssesmentDates.Rows(day)("MHC_DESC")) & "</td>"
                         strDateHTML = strDateHTML & "<td style='display:none;'> <input type='hidden' id='hdnDocCode' value='" & Enc(IpnursesAssesmentDates.Rows(day)("DO_CODE")) & "' > </td>"
@@ -180,12 +180,12 @@ Partial Class EMR_NursesAssessment
                     Exit Sub
 
                 ElseIf nursesAssesmentdates IsNot Nothing AndAlso nursesAssesmentdates.Rows.Count > 0 Then
-                    Dim opdatedata As String = ""
+                    Dim opvisitdate As String = ""
                     If Not IsDBNull(nursesAssesmentdates.Rows(0)("visitDate")) Then
-                        opdatedata = cldbfunction.GetDateString(CDate(nursesAssesmentdates.Rows(0)("visitDate")), "dd/MM/yyyy")
+                        opvisitdate = cldbfunction.GetDateString(CDate(nursesAssesmentdates.Rows(0)("visitDate")), "dd/MM/yyyy")
                     End If
 
-                    spnDate.InnerText = IIf(Not IsDBNull(nursesAssesmentdates.Rows(0)("visitDate")), opdatedata, "")
+                    spnDate.InnerText = IIf(Not IsDBNull(nursesAssesmentdates.Rows(0)("visitDate")), opvisitdate, "")
                     If Not IsDBNull(nursesAssesmentdates.Rows(0)("MHC_DESC")) Then
                         spnHospital.InnerText = nursesAssesmentdates.Rows(0)("MHC_DESC")
                     Else
@@ -211,9 +211,9 @@ Partial Class EMR_NursesAssessment
                     strDateHTML = strDateHTML & "</tr>"
                     For day As Integer = 0 To nursesAssesmentdates.Rows.Count - 1
 
-                        Dim opdatedat As String = ""
+                        Dim rowDate As String = ""
                         If Not IsDBNull(nursesAssesmentdates.Rows(day)("visitDate")) Then
-                            opdatedat = cldbfunction.GetDateString(CDate(nursesAssesmentdates.Rows(day)("visitDate")), "dd/MM/yyyy")
+                            rowDate = cldbfunction.GetDateString(CDate(nursesAssesmentdates.Rows(day)("visitDate")), "dd/MM/yyyy")
 
                         End If
                         If day = 0 Then
@@ -223,7 +223,7 @@ Partial Class EMR_NursesAssessment
                         End If
                         ' Same cell layout as the inpatient loop, so client code can read both
                         ' lists alike. Only the source columns differ.
-                        strDateHTML = strDateHTML & "<td data-slno='" & Enc(nursesAssesmentdates.Rows(day)("Slno")) & "' data-Mhcode = '" & Enc(nursesAssesmentdates.Rows(day)("Mhcode")) & "' data-visitdate='" & opdatedat & "'>" & opdatedat & "<input type='hidden' id='hdnEntryDate' value='" & Enc(opdatedat) & "'/> </td>"
+                        strDateHTML = strDateHTML & "<td data-slno='" & Enc(nursesAssesmentdates.Rows(day)("Slno")) & "' data-Mhcode = '" & Enc(nursesAssesmentdates.Rows(day)("Mhcode")) & "' data-visitdate='" & rowDate & "'>" & rowDate & "<input type='hidden' id='hdnEntryDate' value='" & Enc(rowDate) & "'/> </td>"
                         strDateHTML = strDateHTML & "<td>" & Enc(nursesAssesmentdates.Rows(day)("SalutAlieas")) & " " & Enc(nursesAssesmentdates.Rows(day)("DOC_NAME")) & ", " & Enc(nursesAssesmentdates.Rows(day)("Speciality")) & "</td>"
                         strDateHTML = strDateHTML & "<td>" & Enc(nursesAssesmentdates.Rows(day)("MHC_DESC")) & "</td>"
                         strDateHTML = strDateHTML & "<td style='display:none;'> <input type='hidden' id='hdnDocCode' value='" & Enc(nursesAssesmentdates.Rows(day)("DO_CODE")) & "' > </td>"
