@@ -39,7 +39,7 @@ Partial Class EMR_NursesAssessment
 
                     ' The patient number comes from the query string, not from the retrieved row.
                     lblPatientNo.InnerText = IIf(Not IsNothing(Request("pt_no")), Request("pt_no"), "")
-                    lblPatName.InnerText = StrConv((itm("PTC_PTNAME")), VbStrConv.ProperCase)
+                    lblPatName.InnerText = StrConv(itm("PTC_PTNAME"), VbStrConv.ProperCase)
 
                     ' A null sex leaves the label empty. Codes other than F, M and T show as
                     ' Other. For example, F with PtAge 42 gives "Female/42".
