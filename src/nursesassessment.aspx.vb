@@ -86,10 +86,8 @@ Partial Class EMR_NursesAssessment
     End Sub
 
     Private Sub LoadPreviousVisits()
-        Dim opConsultAdapter As New OpConsultBLL
         Dim cldbfunction As New ClassDbFunctions
         Dim objVitalsBll As New VitalsBLL
-        Dim objOpConsultDto As New OpConsultDto
         Dim objNurseStationBll As New NurseStationBLL
 
         Dim IpnursesAssesmentDates As New DataTable

@@ -72,8 +72,4 @@ Namespace Cylaza.Mediware.CAS.Core
             Return settings
         End Function
     End Class
-
-    ''' <summary>The page creates it and calls no member.</summary>
-    Public Class OpConsultBLL
-    End Class
 End Namespace

@@ -6,8 +6,4 @@ Namespace Cylaza.Mediware.CAS.Domain
     Public Class CareDeskSettingsDto
         Public Property ShowSignificantData As Boolean
     End Class
-
-    ''' <summary>The page creates it and uses no member.</summary>
-    Public Class OpConsultDto
-    End Class
 End Namespace
