@@ -22,7 +22,7 @@ Partial Class EMR_NursesAssessment
 
             Call Me.LoadPreviousVisits()
 
-            Dim d As New DataTable
+            Dim dtPatient As New DataTable
             Dim docBLL As New DoctorBLL
             Dim docDTO As New DoctorDto
             Dim objPatientBll As New PatientBLL
@@ -32,10 +32,10 @@ Partial Class EMR_NursesAssessment
             ' that case its labels stay empty.
             If Request("Callfrom") = "PS" Then
                 DivRightCloseButton.Visible = True
-                d = objPatientBll.GetPatientById(Request.Item("pt_no"), "", "", "", "")
+                dtPatient = objPatientBll.GetPatientById(Request.Item("pt_no"), "", "", "", "")
 
-                If d.Rows.Count > 0 Then
-                    Dim itm As DataRow = d.Rows.Item(0)
+                If dtPatient.Rows.Count > 0 Then
+                    Dim itm As DataRow = dtPatient.Rows.Item(0)
 
                     ' The patient number comes from the query string, not from the retrieved row.
                     lblPatientNo.InnerText = IIf(Not IsNothing(Request("pt_no")), Request("pt_no"), "")
